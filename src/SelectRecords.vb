@@ -37,7 +37,8 @@ Partial Public Class SelectRecords
         count = 0
 
         sqlStr = "SELECT Employees.EmployeeID, Employees.FirstName, Employees.LastName, Employees.Title FROM Employees WHERE "
-        strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\Program Files\Microsoft Office\Office11\Samples\Northwind.mdb;"
+        strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
+            ConfigurationManager.AppSettings("NorthwindDatabase") & ";"
 
         objConnect = New OleDb.OleDbConnection(strConn)
 
@@ -180,8 +181,8 @@ Partial Public Class SelectRecords
 
         objWordApp.Visible = True
 
-        Dim templatePath As String = "C:\Visual Studio Projects\" & _
-            "PopulateAWordDocument\PopulateAWordDocumentXML.dot"
+        Dim templatePath As String = IO.Path.Combine( _
+            ConfigurationManager.AppSettings("TemplatesFolder"), "PopulateAWordDocumentXML.dot")
 
         objWordDoc = objWordApp.Documents.Add(templatePath)
 
@@ -210,6 +211,49 @@ Partial Public Class SelectRecords
                 End If
             Next
         End With
+
+        ' No Quit is called, so Word stays open and visible with the filled document.
+        objWordDoc = Nothing
+        objWordApp = Nothing
+
+    End Sub
+
+    ' Wired by the AddHandler in New, so it has no Handles clause.
+    Private Sub btnDisplaywithBookmarks_Click(ByVal sender As System.Object, _
+        ByVal e As System.EventArgs)
+
+        Dim objWordApp As New Word.Application
+        Dim objWordDoc As New Word.Document
+        Dim nBkmks As Int32
+
+        objWordApp.Visible = True
+
+        Dim templatePath As String = IO.Path.Combine( _
+            ConfigurationManager.AppSettings("TemplatesFolder"), "PopulateAWordDocument.dot")
+
+        objWordDoc = objWordApp.Documents.Add(templatePath)
+
+        ' Word deletes a bookmark whose range text is set, so the loop runs from the last one back
+        ' and the index of each bookmark still to fill stays the same.
+        For nBkmks = objWordDoc.Bookmarks.Count To 1 Step -1
+            Dim where As String = objWordDoc.Bookmarks.Item(nBkmks).Name
+            If where = "Date" Then
+                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Format(Now(), "d").ToString
+            ElseIf where = "EmployeeID" Then
+                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtEmployeeID.Text
+            ElseIf where = "FirstName" Then
+                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtFirstName.Text
+            ElseIf where = "LastName" Then
+                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtLastName.Text
+            ElseIf where = "Title" Then
+                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtTitle.Text
+            Else
+                MsgBox("You have a bookmark in the document that is not " & _
+                "mapped in the btnDisplaywithBookmarks_Click event handler. Make " & _
+                "sure that you have accounted for all bookmarks in your " & _
+                "procedure.")
+            End If
+        Next
 
         ' No Quit is called, so Word stays open and visible with the filled document.
         objWordDoc = Nothing
