@@ -58,6 +58,7 @@ Partial Public Class SelectRecords
             txtFirstName.Text = "" And txtLastName.Text = "" And _
             txtTitle.Text = "" Then
             MsgBox("You must use at least one search criteria.")
+            objConnect.Close()
             Exit Sub
         Else
             objReader = objCmd.ExecuteReader()
@@ -74,6 +75,9 @@ Partial Public Class SelectRecords
         If count > 1 Then
             MsgBox("The criteria matched more than one record. " & _
                 "Please refine your search and try again.")
+            objReader.Close()
+            objCmd.Dispose()
+            objConnect.Close()
             Exit Sub
         End If
 
@@ -176,7 +180,7 @@ Partial Public Class SelectRecords
         ByVal e As System.EventArgs) Handles btnDisplaywithXML.Click
 
         Dim objWordApp As New Word.Application
-        Dim objWordDoc As New Word.Document
+        Dim objWordDoc As Word.Document
         Dim nBkmks As Int32
 
         objWordApp.Visible = True
@@ -223,7 +227,7 @@ Partial Public Class SelectRecords
         ByVal e As System.EventArgs)
 
         Dim objWordApp As New Word.Application
-        Dim objWordDoc As New Word.Document
+        Dim objWordDoc As Word.Document
         Dim nBkmks As Int32
 
         objWordApp.Visible = True

@@ -26,7 +26,7 @@ Namespace Microsoft.Office.Interop.Word
         Friend ReadOnly Names As New XmlNamespaceManager(xml.NameTable)
         Private ReadOnly path As String
 
-        Public Sub New()
+        Private Sub New()
             Names.AddNamespace("w", "http://schemas.microsoft.com/office/word/2003/wordml")
             Names.AddNamespace("aml", "http://schemas.microsoft.com/aml/2001/core")
         End Sub

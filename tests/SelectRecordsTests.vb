@@ -111,6 +111,9 @@ Public Class SelectRecordsTests
         Fill("", "", "", title)
         Assert.Equal({message}, Click("btnSearch"))
         Assert.Equal({"", "", "", title}, Boxes())
+        ' The search leaves no file of the process open on the database.
+        Assert.DoesNotContain(IO.Directory.GetFileSystemEntries("/proc/self/fd"), _
+            Function(fd) ("" & Mono.Unix.UnixPath.TryReadLink(fd)).EndsWith("Northwind.db"))
     End Sub
 
     <Fact>
