@@ -198,7 +198,7 @@ Partial Public Class SelectRecords
                 If where = "Date" Then
                     ' "d" is the short date pattern of the current culture.
                     objWordDoc.XMLNodes.Item(nBkmks).Text = _
-                        Format(Now(), "d").ToString
+                        Format(Now(), "d")
                 ElseIf where = "EmployeeID" Then
                     objWordDoc.XMLNodes.Item(nBkmks).Text = Me.txtEmployeeID.Text
                 ElseIf where = "FirstName" Then
@@ -242,7 +242,7 @@ Partial Public Class SelectRecords
         For nBkmks = objWordDoc.Bookmarks.Count To 1 Step -1
             Dim where As String = objWordDoc.Bookmarks.Item(nBkmks).Name
             If where = "Date" Then
-                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Format(Now(), "d").ToString
+                objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Format(Now(), "d")
             ElseIf where = "EmployeeID" Then
                 objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtEmployeeID.Text
             ElseIf where = "FirstName" Then
