@@ -54,7 +54,7 @@ Partial Public Class SelectRecords
         If Not Me.txtLastName.Text = "" Then objCmd.Parameters.AddWithValue("?", Me.txtLastName.Text)
         If Not Me.txtTitle.Text = "" Then objCmd.Parameters.AddWithValue("?", Me.txtTitle.Text)
         ' Make sure that user entered at least one search criterion.
-        If txtEmployeeID.Text = "" And txtEmployeeID.Text = "" And _
+        If txtEmployeeID.Text = "" And _
             txtFirstName.Text = "" And txtLastName.Text = "" And _
             txtTitle.Text = "" Then
             MsgBox("You must use at least one search criteria.")
