@@ -181,7 +181,7 @@ Partial Public Class SelectRecords
 
         Dim objWordApp As New Word.Application
         Dim objWordDoc As Word.Document
-        Dim nBkmks As Int32
+        Dim nNodes As Int32
 
         objWordApp.Visible = True
 
@@ -193,20 +193,20 @@ Partial Public Class SelectRecords
         With objWordDoc
             ' Word collections are 1-based. An unmapped tag shows its message and the loop goes on
             ' with the next node.
-            For nBkmks = 1 To objWordDoc.XMLNodes.Count
-                Dim where As String = objWordDoc.XMLNodes.Item(nBkmks).BaseName
-                If where = "Date" Then
+            For nNodes = 1 To objWordDoc.XMLNodes.Count
+                Dim tagName As String = objWordDoc.XMLNodes.Item(nNodes).BaseName
+                If tagName = "Date" Then
                     ' "d" is the short date pattern of the current culture.
-                    objWordDoc.XMLNodes.Item(nBkmks).Text = _
+                    objWordDoc.XMLNodes.Item(nNodes).Text = _
                         Format(Now(), "d")
-                ElseIf where = "EmployeeID" Then
-                    objWordDoc.XMLNodes.Item(nBkmks).Text = Me.txtEmployeeID.Text
-                ElseIf where = "FirstName" Then
-                    objWordDoc.XMLNodes.Item(nBkmks).Text = Me.txtFirstName.Text
-                ElseIf where = "LastName" Then
-                    objWordDoc.XMLNodes.Item(nBkmks).Text = Me.txtLastName.Text
-                ElseIf where = "Title" Then
-                    objWordDoc.XMLNodes.Item(nBkmks).Text = Me.txtTitle.Text
+                ElseIf tagName = "EmployeeID" Then
+                    objWordDoc.XMLNodes.Item(nNodes).Text = Me.txtEmployeeID.Text
+                ElseIf tagName = "FirstName" Then
+                    objWordDoc.XMLNodes.Item(nNodes).Text = Me.txtFirstName.Text
+                ElseIf tagName = "LastName" Then
+                    objWordDoc.XMLNodes.Item(nNodes).Text = Me.txtLastName.Text
+                ElseIf tagName = "Title" Then
+                    objWordDoc.XMLNodes.Item(nNodes).Text = Me.txtTitle.Text
                 Else
                     MsgBox("You have an XML tag in the document that is not " & _
                     "mapped in the btnDisplay_Click event handler. Make " & _
@@ -240,16 +240,16 @@ Partial Public Class SelectRecords
         ' Word deletes a bookmark whose range text is set, so the loop runs from the last one back
         ' and the index of each bookmark still to fill stays the same.
         For nBkmks = objWordDoc.Bookmarks.Count To 1 Step -1
-            Dim where As String = objWordDoc.Bookmarks.Item(nBkmks).Name
-            If where = "Date" Then
+            Dim bookmarkName As String = objWordDoc.Bookmarks.Item(nBkmks).Name
+            If bookmarkName = "Date" Then
                 objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Format(Now(), "d")
-            ElseIf where = "EmployeeID" Then
+            ElseIf bookmarkName = "EmployeeID" Then
                 objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtEmployeeID.Text
-            ElseIf where = "FirstName" Then
+            ElseIf bookmarkName = "FirstName" Then
                 objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtFirstName.Text
-            ElseIf where = "LastName" Then
+            ElseIf bookmarkName = "LastName" Then
                 objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtLastName.Text
-            ElseIf where = "Title" Then
+            ElseIf bookmarkName = "Title" Then
                 objWordDoc.Bookmarks.Item(nBkmks).Range.Text = Me.txtTitle.Text
             Else
                 MsgBox("You have a bookmark in the document that is not " & _
